@@ -1,0 +1,68 @@
+' Each test drives a shown Form1 the way a user does: it fills the boxes, picks the scale by its
+' place in the list and clicks the button.
+Public Class Form1Tests
+
+    Private Shared Function ShownForm() As tfh3.Form1
+        Dim f As New tfh3.Form1()
+        f.Show()
+        Return f
+    End Function
+
+    Private Shared Function Tab1(f As tfh3.Form1, lat As String, lon As String, scale As Integer) As String
+        f.TextBox1.Text = lat
+        f.TextBox2.Text = lon
+        f.ComboBox1.SelectedIndex = scale
+        f.Button1.PerformClick()
+        Return f.TextBox3.Text
+    End Function
+
+    Private Shared Function Tab2(f As tfh3.Form1, sheet As String) As String
+        f.TabControl1.SelectedIndex = 1
+        f.TextBox4.Text = sheet
+        f.Button2.PerformClick()
+        Return f.txtweidu.Text & " " & f.txtjingdu.Text
+    End Function
+
+    <Fact>
+    Public Sub StartShowsFourTabsAndSelects1To10000()
+        Using f = ShownForm()
+            Assert.Equal(4, f.TabControl1.TabPages.Count)
+            Assert.Equal(11, f.ComboBox1.Items.Count)
+            Assert.Equal("1:1万", f.ComboBox1.Text)
+            Assert.Equal("1:1万", f.ComboBox2.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Tab1GivesTheSheetNumber()
+        Using f = ShownForm()
+            Assert.Equal("J50D001005", Tab1(f, "39°54′30″", "116°28′25″", 3))
+            Assert.Equal("J50", Tab1(f, "39°54′30″", "116°28′25″", 0))
+            Assert.Equal("J50J00270475", Tab1(f, "39°54′30″", "116°28′25″", 9))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Tab2GivesTheSouthWestCorner()
+        Using f = ShownForm()
+            Assert.Equal("39°40′0″ 114°0′0″", Tab2(f, "j50d001001"))
+            Assert.Equal("J50D001001", f.TextBox4.Text)
+            Assert.Equal("39°59′47.5″ 114°0′0″", Tab2(f, "J50J00010001"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Tab3TypingSetsTheScaleAndTheOptions()
+        Using f = ShownForm()
+            f.TabControl1.SelectedIndex = 2
+            f.TextBox5.Text = "j50e"
+            Assert.Equal("J50E", f.TextBox5.Text)
+            Assert.Equal("1:5万", f.ComboBox2.Text)
+            Assert.True(f.Radbtda.Checked)
+            Assert.Equal("提示：当前图幅号的比例尺为1:5万", f.Label8.Text)
+            f.TextBox5.Text = "j50k"
+            Assert.False(f.Radbtda.Visible)
+            Assert.True(f.Radbtxiao.Checked)
+        End Using
+    End Sub
+End Class
