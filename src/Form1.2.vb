@@ -8,9 +8,8 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub Button1_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        ' Indexed by the 4° latitude row minus one, so only latitudes below 44° have a letter;
-        ' higher values overflow the array.
-        Dim JWWBH() As String = {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K"}
+        ' Indexed by the 4° latitude row minus one, from A (0° to 4°) to V (84° to 88°).
+        Dim JWWBH() As String = {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V"}
         Dim y1 As Double, x1 As Double
         Dim y As Integer, x As Integer
         Dim sheetnum As Integer, x0 As Integer, r0 As Double, c0 As Double, rw As String

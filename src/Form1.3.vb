@@ -10,7 +10,7 @@ Partial Public Class Form1
     ''' their previous values.
     ''' </summary>
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
-        Dim Zi() As String = {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K"}
+        Dim Zi() As String = {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V"}
         Dim rx1 As New Regex("^[A-Z]")
         Dim rx2 As New Regex("^[B-I]")
         Dim rx4 As New Regex("^[J-K]")
@@ -26,13 +26,13 @@ Partial Public Class Form1
         S5 = TextBox4.Text
         L1 = Len(S5)
         ' Layout is a row letter, a two-digit column number and a scale letter, then row and
-        ' column numbers of three digits each (ten characters) or four digits each (twelve). These
-        ' slices need at least four characters.
+        ' column numbers of three digits each (ten characters) or four digits each (twelve). A
+        ' 1:100万 number has three characters and no scale letter, so Mid leaves T3 empty there.
         T1 = S5.Substring(0, 1)
         ' The assignment to Integer converts the two characters implicitly, so non-digits raise
         ' InvalidCastException.
         T2 = S5.Substring(1, 2)
-        T3 = S5.Substring(3, 1)
+        T3 = Mid(S5, 4, 1)
         Select Case L1
             Case 3
                 If Not (rx1.IsMatch(T1) Or T2 < 61) Then
@@ -40,7 +40,8 @@ Partial Public Class Form1
                     Exit Sub
                 End If
 
-                S1 = TextBox4.Text
+                ' A 1:100万 sheet is scale letter A with row 1 and column 1.
+                S1 = TextBox4.Text & "A001001"
                 T5 = S1.Substring(3, 1)
                 Select Case T5
                     Case "J", "K"

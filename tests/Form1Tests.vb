@@ -39,6 +39,7 @@ Public Class Form1Tests
             Assert.Equal("J50D001005", Tab1(f, "39°54′30″", "116°28′25″", 3))
             Assert.Equal("J50", Tab1(f, "39°54′30″", "116°28′25″", 0))
             Assert.Equal("J50J00270475", Tab1(f, "39°54′30″", "116°28′25″", 9))
+            Assert.Equal("L52D007002", Tab1(f, "45°45′0″", "126°38′0″", 3))
         End Using
     End Sub
 
@@ -48,6 +49,8 @@ Public Class Form1Tests
             Assert.Equal("39°40′0″ 114°0′0″", Tab2(f, "j50d001001"))
             Assert.Equal("J50D001001", f.TextBox4.Text)
             Assert.Equal("39°59′47.5″ 114°0′0″", Tab2(f, "J50J00010001"))
+            Assert.Equal("36°0′0″ 114°0′0″", Tab2(f, "J50"))
+            Assert.Equal("45°40′0″ 126°30′0″", Tab2(f, "L52D007002"))
         End Using
     End Sub
 
