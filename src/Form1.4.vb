@@ -98,6 +98,76 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Lists in DataGridView1 the sheets of ComboBox2's scale that lie in the typed sheet (Radbtda) or
+    ''' the one sheet that holds it (Radbtxiao).
+    ''' </summary>
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        ' Sheets along each side of the 1:100万 sheet for scale letters A to K, which are ComboBox2's
+        ' items in order.
+        Dim k() As Integer = {1, 2, 4, 12, 24, 48, 96, 192, 576, 1152, 2304}
+        Dim S As String = TextBox5.Text
+        Dim T3 As String
+        Dim R, C, n, i, j As Integer
+        ' Read as Button2 reads TextBox4; a 1:100万 sheet is scale letter A with row 1 and column 1.
+        Select Case Len(S)
+            Case 3
+                T3 = "A"
+                R = 1
+                C = 1
+            Case 10
+                T3 = S.Substring(3, 1)
+                R = S.Substring(4, 3)
+                C = S.Substring(7, 3)
+            Case 12
+                T3 = S.Substring(3, 1)
+                R = S.Substring(4, 4)
+                C = S.Substring(8, 4)
+            Case Else
+                T3 = ""
+        End Select
+        Dim a As Integer = "ABCDEFGHIJK".IndexOf(T3)
+        Dim b As Integer = ComboBox2.Items.IndexOf(ComboBox2.Text)
+        If T3 = "" Or a < 0 Then
+            MsgBox("图幅号输入有误，请重新输入")
+            Exit Sub
+        End If
+        ' A scale text that matches no item leaves the grid as it was.
+        If b < 0 Then Exit Sub
+        If (Radbtda.Checked And b < a) Or (Radbtxiao.Checked And b > a) Then
+            MsgBox("所选比例尺与大、小比例尺的选择不符，请重新选择")
+            Exit Sub
+        End If
+
+        If Radbtda.Checked Then
+            ' n × n sheets laid out like the map: north row first, west column first.
+            n = k(b) / k(a)
+            DataGridView1.ColumnCount = n
+            DataGridView1.RowCount = n
+            For i = 0 To n - 1
+                For j = 0 To n - 1
+                    DataGridView1.Rows(i).Cells(j).Value = SheetNumber(S.Substring(0, 3), b, (R - 1) * n + i + 1, (C - 1) * n + j + 1)
+                Next
+            Next
+        Else
+            n = k(a) / k(b)
+            DataGridView1.ColumnCount = 1
+            DataGridView1.RowCount = 1
+            DataGridView1.Rows(0).Cells(0).Value = SheetNumber(S.Substring(0, 3), b, Int((R - 1) / n) + 1, Int((C - 1) / n) + 1)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes a sheet number as Button1_Click_1 does: row letter and column, then scale letter, row and
+    ''' column with three digits, or four for J and K; at 1:100万 (index 0) the row letter and column alone.
+    ''' </summary>
+    Private Function SheetNumber(ByVal rowColumn As String, ByVal scaleIndex As Integer, ByVal row As Integer, ByVal column As Integer) As String
+        Dim digits As String = "000"
+        If scaleIndex = 0 Then Return rowColumn
+        If scaleIndex >= 9 Then digits = "0000"
+        Return rowColumn & "ABCDEFGHIJK".Substring(scaleIndex, 1) & Format(row, digits) & Format(column, digits)
+    End Function
+
     Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged
         ' Same caret handling as TextBox5: save, upper-case, restore.
         Dim caretPos As Integer = TextBox4.SelectionStart

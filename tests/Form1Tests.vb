@@ -23,6 +23,18 @@ Public Class Form1Tests
         Return f.txtweidu.Text & " " & f.txtjingdu.Text
     End Function
 
+    Private Shared Function Tab3(f As tfh3.Form1, sheet As String, scale As Integer) As String
+        f.TabControl1.SelectedIndex = 2
+        f.TextBox5.Text = sheet
+        f.ComboBox2.SelectedIndex = scale
+        f.Button3.PerformClick()
+        Dim rows As New List(Of String)
+        For Each row As DataGridViewRow In f.DataGridView1.Rows
+            rows.Add(String.Join(" ", row.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value)))
+        Next
+        Return String.Join(" / ", rows)
+    End Function
+
     <Fact>
     Public Sub StartShowsFourTabsAndSelects1To10000()
         Using f = ShownForm()
@@ -66,6 +78,19 @@ Public Class Form1Tests
             f.TextBox5.Text = "j50k"
             Assert.False(f.Radbtda.Visible)
             Assert.True(f.Radbtxiao.Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Tab3ListsTheSheetsAtTheChosenScale()
+        Using f = ShownForm()
+            Assert.Equal("J50E005009 J50E005010 / J50E006009 J50E006010", Tab3(f, "J50D003005", 4))
+            Assert.Equal("J50J00010001 J50J00010002 / J50J00020001 J50J00020002", Tab3(f, "J50I001001", 9))
+            Assert.Equal("J50B001001 J50B001002 / J50B002001 J50B002002", Tab3(f, "J50", 1))
+            f.TextBox5.Text = "J50E006010"
+            f.Radbtxiao.Checked = True
+            Assert.Equal("J50D003005", Tab3(f, "J50E006010", 3))
+            Assert.Equal("J50", Tab3(f, "J50E006010", 0))
         End Using
     End Sub
 End Class
