@@ -11,7 +11,8 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Dim Zi() As String = {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V"}
-        Dim rx1 As New Regex("^[A-Z]")
+        Dim rx1 As New Regex("^[A-V]")
+        Dim rx3 As New Regex("^.[0-9]{2}(.[0-9]*)?$")
         Dim rx2 As New Regex("^[B-I]")
         Dim rx4 As New Regex("^[J-K]")
         Dim S1 As String
@@ -28,14 +29,17 @@ Partial Public Class Form1
         ' Layout is a row letter, a two-digit column number and a scale letter, then row and
         ' column numbers of three digits each (ten characters) or four digits each (twelve). A
         ' 1:100万 number has three characters and no scale letter, so Mid leaves T3 empty there.
+        ' The slices below need three characters, and those that go into an Integer must be digits.
+        If rx3.IsMatch(S5) = False Then
+            MsgBox("图幅号输入有误，请重新输入")
+            Exit Sub
+        End If
         T1 = S5.Substring(0, 1)
-        ' The assignment to Integer converts the two characters implicitly, so non-digits raise
-        ' InvalidCastException.
         T2 = S5.Substring(1, 2)
         T3 = Mid(S5, 4, 1)
         Select Case L1
             Case 3
-                If Not (rx1.IsMatch(T1) Or T2 < 61) Then
+                If Not (rx1.IsMatch(T1) And T2 < 61) Then
                     MsgBox("图幅号输入错误")
                     Exit Sub
                 End If
@@ -124,7 +128,7 @@ Partial Public Class Form1
                 X1 = S5.Substring(4, 3)
                 X2 = S5.Substring(7, 3)
 
-                ' Every part must hold: a leading letter, a column number under 61, a scale letter
+                ' Every part must hold: a row letter A to V, a column number under 61, a scale letter
                 ' B to I, and both sequence numbers no greater than scale.
                 If rx1.IsMatch(T1) = False Or T2 >= 61 Or rx2.IsMatch(T3) = False Or X1 > scale Or X2 > scale Then
                     MsgBox("图幅号输入错误")

@@ -35,6 +35,23 @@ Public Class Form1Tests
         Return String.Join(" / ", rows)
     End Function
 
+    ' Runs a click while a timer closes the message box that a wrong input brings up, and tells
+    ' whether one came.
+    Private Shared Function MessageShown(click As Action) As Boolean
+        Dim shown As Boolean = False
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each box In Application.OpenForms.OfType(Of Form)().Where(Function(o) Not TypeOf o Is tfh3.Form1).ToList()
+                                       shown = True
+                                       box.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            click()
+        End Using
+        Return shown
+    End Function
+
     <Fact>
     Public Sub StartShowsFourTabsAndSelects1To10000()
         Using f = ShownForm()
@@ -63,6 +80,9 @@ Public Class Form1Tests
             Assert.Equal("39°59′47.5″ 114°0′0″", Tab2(f, "J50J00010001"))
             Assert.Equal("36°0′0″ 114°0′0″", Tab2(f, "J50"))
             Assert.Equal("45°40′0″ 126°30′0″", Tab2(f, "L52D007002"))
+            Assert.True(MessageShown(Sub() Tab2(f, "")))
+            Assert.True(MessageShown(Sub() Tab2(f, "X50D001001")))
+            Assert.Equal("45°40′0″ 126°30′0″", f.txtweidu.Text & " " & f.txtjingdu.Text)
         End Using
     End Sub
 
