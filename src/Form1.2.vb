@@ -16,8 +16,12 @@ Partial Public Class Form1
 
         Dim str1 As String = TextBox1.Text
         Dim str As String = TextBox2.Text
-        ' Each text must hold degrees, minutes and seconds marked with °, ′ and ″ in that order; a
-        ' missing mark leaves no element 1 and the split throws.
+        ' Each text must hold degrees, minutes and seconds marked with °, ′ and ″ in that order. The
+        ' splits below need a ° and then a ′, so a text without them is refused with a message.
+        If Not (str1 Like "*°*′*" And str Like "*°*′*") Then
+            MsgBox("经纬度输入有误，请重新输入")
+            Exit Sub
+        End If
         Dim str2() As String = Split(str1, "°")
         Dim str3() As String = Split(str2(1), "′")
         Dim str4() As String = Split(str3(1), "″")

@@ -34,10 +34,10 @@ Partial Public Class Form1
         ' part Val cannot read counts as 0. Example: 39 + 54/60 + 30/3600 = 39.9083.
         dms1 = Val(Split(a1, "°")(0)) + Val(Split(Split(a1, "°")(1), "′")(0)) / 60 + Val(Split(Split(Split(a1, "°")(1), "′")(1), "″")(0)) / 3600
         dms2 = Val(Split(a2, "°")(0)) + Val(Split(Split(a2, "°")(1), "′")(0)) / 60 + Val(Split(Split(Split(a2, "°")(1), "′")(1), "″")(0)) / 3600
-        Dim jl() As String = {"A", "B", "C", "D", "e", "F", "G", "H", "I", "J", "K"}
+        Dim jl() As String = {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V"}
         Dim x, y As Integer
         ' The row letter comes from 4° latitude bands counted up from 0°: 39.9083/4 = 9.98 → 9 + 1
-        ' = 10 → jl(9) "J". jl holds 11 letters, so only latitudes below 44° index it.
+        ' = 10 → jl(9) "J". jl runs from A (0° to 4°) to V (84° to 88°).
         x = Int(dms1 / 4) + 1
         ' The column comes from 6° longitude zones plus 31: 116.5/6 = 19.4 → 19 + 31 = 50.
         y = Int(dms2 / 6) + 31
