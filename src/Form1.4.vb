@@ -4,6 +4,9 @@ Imports System.Array
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    ' One font serves every cell that DataGridView1_CellFormatting styles.
+    Private ReadOnly cellFont As New Font("宋体", 10)
+
     Private Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
 
     End Sub
@@ -183,7 +186,7 @@ Partial Public Class Form1
 
         e.CellStyle.ForeColor = Color.Red
         e.CellStyle.BackColor = Color.LightYellow
-        e.CellStyle.Font = New Font("宋体", 10)
+        e.CellStyle.Font = cellFont
 
         e.CellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
         ' This header style runs again for every formatted cell, though it only needs setting
