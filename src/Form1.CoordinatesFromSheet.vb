@@ -100,26 +100,26 @@ Partial Public Class Form1
                 txtweidu.Text = Int(result2 / 3600) & "°" & Int((result2 Mod 3600) / 60) & "′" & result2 Mod 60 & "″"
                 txtjingdu.Text = Int(x / 3600) & "°" & Int((x Mod 3600) / 60) & "′" & x Mod 60 & "″"
             Case 10
-                Dim scale As Integer
+                Dim sheetsPerSide As Integer
                 ' Highest row or column number allowed for each scale letter, which is the number
                 ' of sheets along each side of the base sheet.
                 Select Case T3
                     Case "B"
-                        scale = 2
+                        sheetsPerSide = 2
                     Case "C"
-                        scale = 4
+                        sheetsPerSide = 4
                     Case "D"
-                        scale = 12
+                        sheetsPerSide = 12
                     Case "E"
-                        scale = 24
+                        sheetsPerSide = 24
                     Case "F"
-                        scale = 48
+                        sheetsPerSide = 48
                     Case "G"
-                        scale = 96
+                        sheetsPerSide = 96
                     Case "H"
-                        scale = 192
+                        sheetsPerSide = 192
                     Case "I"
-                        scale = 576
+                        sheetsPerSide = 576
                     Case Else
                         MsgBox("图幅号输入有误，请重新输入")
                         Exit Sub
@@ -129,8 +129,8 @@ Partial Public Class Form1
                 X2 = S5.Substring(7, 3)
 
                 ' Every part must hold: a row letter A to V, a column number under 61, a scale letter
-                ' B to I, and both sequence numbers no greater than scale.
-                If rx1.IsMatch(T1) = False Or T2 >= 61 Or rx2.IsMatch(T3) = False Or X1 > scale Or X2 > scale Then
+                ' B to I, and both sequence numbers no greater than sheetsPerSide.
+                If rx1.IsMatch(T1) = False Or T2 >= 61 Or rx2.IsMatch(T3) = False Or X1 > sheetsPerSide Or X2 > sheetsPerSide Then
                     MsgBox("图幅号输入错误")
                     Exit Sub
                 End If
@@ -151,7 +151,7 @@ Partial Public Class Form1
                 End Select
 
                 ' Sheet height and width in degrees for each scale letter. 4 / dimensionX1 is the
-                ' row count used below, and it equals the scale limit checked above, e.g. I: 4 /
+                ' row count used below, and it equals sheetsPerSide checked above, e.g. I: 4 /
                 ' (1/144) = 576.
                 Select Case T5
                     Case "A"
@@ -202,12 +202,12 @@ Partial Public Class Form1
                 txtweidu.Text = Int(result2 / 3600) & "°" & Int((result2 Mod 3600) / 60) & "′" & result2 Mod 60 & "″"
                 txtjingdu.Text = Int(x / 3600) & "°" & Int((x Mod 3600) / 60) & "′" & x Mod 60 & "″"
             Case 12
-                Dim scale As Integer
+                Dim sheetsPerSide As Integer
                 Select Case T3
                     Case "J"
-                        scale = 1152
+                        sheetsPerSide = 1152
                     Case "K"
-                        scale = 2304
+                        sheetsPerSide = 2304
                     Case Else
                         MsgBox("图幅号输入有误，请重新输入")
                         Exit Sub
@@ -217,7 +217,7 @@ Partial Public Class Form1
                 X1 = S5.Substring(4, 4)
                 X2 = S5.Substring(8, 4)
 
-                If rx1.IsMatch(T1) = False Or T2 >= 61 Or rx4.IsMatch(T3) = False Or X1 > scale Or X2 > scale Then
+                If rx1.IsMatch(T1) = False Or T2 >= 61 Or rx4.IsMatch(T3) = False Or X1 > sheetsPerSide Or X2 > sheetsPerSide Then
                     MsgBox("图幅号输入错误")
                     Exit Sub
                 End If

@@ -108,7 +108,7 @@ Partial Public Class Form1
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         ' Sheets along each side of the 1:100万 sheet for scale letters A to K, which are ComboBox2's
         ' items in order.
-        Dim k() As Integer = {1, 2, 4, 12, 24, 48, 96, 192, 576, 1152, 2304}
+        Dim sheetsPerSide() As Integer = {1, 2, 4, 12, 24, 48, 96, 192, 576, 1152, 2304}
         Dim S As String = TextBox5.Text
         Dim T3 As String
         Dim R, C, n, i, j As Integer
@@ -129,34 +129,34 @@ Partial Public Class Form1
             Case Else
                 T3 = ""
         End Select
-        Dim a As Integer = "ABCDEFGHIJK".IndexOf(T3)
-        Dim b As Integer = ComboBox2.Items.IndexOf(ComboBox2.Text)
-        If T3 = "" Or a < 0 Then
+        Dim fromScale As Integer = "ABCDEFGHIJK".IndexOf(T3)
+        Dim toScale As Integer = ComboBox2.Items.IndexOf(ComboBox2.Text)
+        If T3 = "" Or fromScale < 0 Then
             MsgBox("图幅号输入有误，请重新输入")
             Exit Sub
         End If
         ' A scale text that matches no item leaves the grid as it was.
-        If b < 0 Then Exit Sub
-        If (Radbtda.Checked And b < a) Or (Radbtxiao.Checked And b > a) Then
+        If toScale < 0 Then Exit Sub
+        If (Radbtda.Checked And toScale < fromScale) Or (Radbtxiao.Checked And toScale > fromScale) Then
             MsgBox("所选比例尺与大、小比例尺的选择不符，请重新选择")
             Exit Sub
         End If
 
         If Radbtda.Checked Then
             ' n × n sheets laid out like the map: north row first, west column first.
-            n = k(b) / k(a)
+            n = sheetsPerSide(toScale) / sheetsPerSide(fromScale)
             DataGridView1.ColumnCount = n
             DataGridView1.RowCount = n
             For i = 0 To n - 1
                 For j = 0 To n - 1
-                    DataGridView1.Rows(i).Cells(j).Value = SheetNumber(S.Substring(0, 3), b, (R - 1) * n + i + 1, (C - 1) * n + j + 1)
+                    DataGridView1.Rows(i).Cells(j).Value = SheetNumber(S.Substring(0, 3), toScale, (R - 1) * n + i + 1, (C - 1) * n + j + 1)
                 Next
             Next
         Else
-            n = k(a) / k(b)
+            n = sheetsPerSide(fromScale) / sheetsPerSide(toScale)
             DataGridView1.ColumnCount = 1
             DataGridView1.RowCount = 1
-            DataGridView1.Rows(0).Cells(0).Value = SheetNumber(S.Substring(0, 3), b, Int((R - 1) / n) + 1, Int((C - 1) / n) + 1)
+            DataGridView1.Rows(0).Cells(0).Value = SheetNumber(S.Substring(0, 3), toScale, Int((R - 1) / n) + 1, Int((C - 1) / n) + 1)
         End If
     End Sub
 

@@ -12,7 +12,7 @@ Partial Public Class Form1
         Dim JWWBH() As String = {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V"}
         Dim y1 As Double, x1 As Double
         Dim y As Integer, x As Integer
-        Dim sheetnum As Integer, x0 As Integer, r0 As Double, c0 As Double, rw As String
+        Dim rownum As Integer, x0 As Integer, r0 As Double, c0 As Double, rw As String
 
         Dim str1 As String = TextBox1.Text
         Dim str As String = TextBox2.Text
@@ -34,7 +34,7 @@ Partial Public Class Form1
         y1 = Val(str2(0)) + Val(str3(0)) / 60 + Val(str4(0)) / 3600
         x1 = Val(str5(0)) + Val(str6(0)) / 60 + Val(str7(0)) / 3600
         ' Each row spans 4° of latitude: 39.908333 / 4 = 9.98, so the row is 10, which gives "J".
-        sheetnum = Int(y1 / 4) + 1
+        rownum = Int(y1 / 4) + 1
         ' Each column spans 6° of east longitude, with the column at 0° numbered 31: 116.4 / 6 =
         ' 19.4, so the column is 50.
         x0 = Int(x1 / 6) + 31
@@ -45,7 +45,7 @@ Partial Public Class Form1
             Case "1:100万"
                 r0 = 4
                 c0 = 6
-                rw = JWWBH(sheetnum - 1) & x0
+                rw = JWWBH(rownum - 1) & x0
                 TextBox3.Text = rw
             Case "1:50万"
                 r0 = 4 / 2
@@ -56,7 +56,7 @@ Partial Public Class Form1
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 ' Columns count from the west edge of the 6° zone, starting at 1.
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(sheetnum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
+                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
                 TextBox3.Text = rw
             Case "1:25万"
                 r0 = 4 / 4
@@ -64,7 +64,7 @@ Partial Public Class Form1
                 Dim str8 As String = "C"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(sheetnum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
+                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
                 TextBox3.Text = rw
             Case "1:10万"
                 r0 = 4 / 12
@@ -72,7 +72,7 @@ Partial Public Class Form1
                 Dim str8 As String = "D"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(sheetnum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
+                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
                 TextBox3.Text = rw
             Case "1:5万"
                 r0 = 4 / 24
@@ -80,7 +80,7 @@ Partial Public Class Form1
                 Dim str8 As String = "E"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(sheetnum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
+                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
                 TextBox3.Text = rw
             Case "1:2.5万"
                 r0 = 4 / 48
@@ -88,7 +88,7 @@ Partial Public Class Form1
                 Dim str8 As String = "F"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(sheetnum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
+                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
                 TextBox3.Text = rw
             Case "1:1万"
                 r0 = 4 / 96
@@ -96,7 +96,7 @@ Partial Public Class Form1
                 Dim str8 As String = "G"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(sheetnum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
+                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
                 TextBox3.Text = rw
             Case "1:5000"
                 r0 = 4 / 192
@@ -104,7 +104,7 @@ Partial Public Class Form1
                 Dim str8 As String = "H"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(sheetnum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
+                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
                 TextBox3.Text = rw
             Case "1:2000"
                 r0 = 4 / 576
@@ -112,7 +112,7 @@ Partial Public Class Form1
                 Dim str8 As String = "I"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(sheetnum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
+                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
                 TextBox3.Text = rw
             Case "1:1000"
                 r0 = 4 / 1152
@@ -121,7 +121,7 @@ Partial Public Class Form1
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
                 ' This scale has up to 1152 rows and columns, so the numbers need four digits.
-                rw = JWWBH(sheetnum - 1) & x0 & str8 & Format(y, "0000") & Format(x, "0000")
+                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "0000") & Format(x, "0000")
                 TextBox3.Text = rw
             Case "1:500"
                 r0 = 4 / 2304
@@ -129,7 +129,7 @@ Partial Public Class Form1
                 Dim str8 As String = "K"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(sheetnum - 1) & x0 & str8 & Format(y, "0000") & Format(x, "0000")
+                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "0000") & Format(x, "0000")
                 TextBox3.Text = rw
         End Select
 
