@@ -16,7 +16,7 @@ Partial Public Class Form1
         Dim rx2 As New Regex("^[B-I]")
         Dim rx4 As New Regex("^[J-K]")
         Dim S1 As String
-        Dim L1, result1 As Integer
+        Dim result1 As Integer
         Dim T1, T3, T5 As String
         Dim T2 As Integer
         Dim X1, X2 As Integer
@@ -25,7 +25,6 @@ Partial Public Class Form1
         Dim y As Integer
         Dim S5 As String
         S5 = TextBox4.Text
-        L1 = Len(S5)
         ' Layout is a row letter, a two-digit column number and a scale letter, then row and
         ' column numbers of three digits each (ten characters) or four digits each (twelve). A
         ' 1:100万 number has three characters and no scale letter, so Mid leaves T3 empty there.
@@ -37,7 +36,7 @@ Partial Public Class Form1
         T1 = S5.Substring(0, 1)
         T2 = S5.Substring(1, 2)
         T3 = Mid(S5, 4, 1)
-        Select Case L1
+        Select Case Len(S5)
             Case 3
                 If Not (rx1.IsMatch(T1) And T2 < 61) Then
                     MsgBox("图幅号输入错误")

@@ -12,7 +12,7 @@ Partial Public Class Form1
         Dim JWWBH() As String = {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V"}
         Dim y1 As Double, x1 As Double
         Dim y As Integer, x As Integer
-        Dim rownum As Integer, x0 As Integer, r0 As Double, c0 As Double, rw As String
+        Dim rownum As Integer, x0 As Integer, r0 As Double, c0 As Double
 
         Dim str1 As String = TextBox1.Text
         Dim str As String = TextBox2.Text
@@ -39,14 +39,12 @@ Partial Public Class Form1
         ' 19.4, so the column is 50.
         x0 = Int(x1 / 6) + 31
 
-        Dim br As String = ComboBox1.Text
         ' A scale text that matches no case leaves TextBox3 unchanged.
-        Select Case br
+        Select Case ComboBox1.Text
             Case "1:100万"
                 r0 = 4
                 c0 = 6
-                rw = JWWBH(rownum - 1) & x0
-                TextBox3.Text = rw
+                TextBox3.Text = JWWBH(rownum - 1) & x0
             Case "1:50万"
                 r0 = 4 / 2
                 c0 = 6 / 2
@@ -56,64 +54,56 @@ Partial Public Class Form1
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 ' Columns count from the west edge of the 6° zone, starting at 1.
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
-                TextBox3.Text = rw
+                TextBox3.Text = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
             Case "1:25万"
                 r0 = 4 / 4
                 c0 = 6 / 4
                 Dim str8 As String = "C"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
-                TextBox3.Text = rw
+                TextBox3.Text = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
             Case "1:10万"
                 r0 = 4 / 12
                 c0 = 6 / 12
                 Dim str8 As String = "D"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
-                TextBox3.Text = rw
+                TextBox3.Text = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
             Case "1:5万"
                 r0 = 4 / 24
                 c0 = 6 / 24
                 Dim str8 As String = "E"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
-                TextBox3.Text = rw
+                TextBox3.Text = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
             Case "1:2.5万"
                 r0 = 4 / 48
                 c0 = 6 / 48
                 Dim str8 As String = "F"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
-                TextBox3.Text = rw
+                TextBox3.Text = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
             Case "1:1万"
                 r0 = 4 / 96
                 c0 = 6 / 96
                 Dim str8 As String = "G"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
-                TextBox3.Text = rw
+                TextBox3.Text = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
             Case "1:5000"
                 r0 = 4 / 192
                 c0 = 6 / 192
                 Dim str8 As String = "H"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
-                TextBox3.Text = rw
+                TextBox3.Text = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
             Case "1:2000"
                 r0 = 4 / 576
                 c0 = 6 / 576
                 Dim str8 As String = "I"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
-                TextBox3.Text = rw
+                TextBox3.Text = JWWBH(rownum - 1) & x0 & str8 & Format(y, "000") & Format(x, "000")
             Case "1:1000"
                 r0 = 4 / 1152
                 c0 = 6 / 1152
@@ -121,16 +111,14 @@ Partial Public Class Form1
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
                 ' This scale has up to 1152 rows and columns, so the numbers need four digits.
-                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "0000") & Format(x, "0000")
-                TextBox3.Text = rw
+                TextBox3.Text = JWWBH(rownum - 1) & x0 & str8 & Format(y, "0000") & Format(x, "0000")
             Case "1:500"
                 r0 = 4 / 2304
                 c0 = 6 / 2304
                 Dim str8 As String = "K"
                 y = 4 / r0 - Int((y1 Mod 4) / r0)
                 x = 1 + Int((x1 Mod 6) / c0)
-                rw = JWWBH(rownum - 1) & x0 & str8 & Format(y, "0000") & Format(x, "0000")
-                TextBox3.Text = rw
+                TextBox3.Text = JWWBH(rownum - 1) & x0 & str8 & Format(y, "0000") & Format(x, "0000")
         End Select
 
     End Sub

@@ -41,12 +41,11 @@ Partial Public Class Form1
         x = Int(dms1 / 4) + 1
         ' The column comes from 6° longitude zones plus 31: 116.5/6 = 19.4 → 19 + 31 = 50.
         y = Int(dms2 / 6) + 31
-        Dim text1 As String = ComboBox1.Text
         Dim j, w As Double
         Dim dms5, dms6 As String
         Dim dms11, dms22 As Integer
         ' The cases must match the ComboBox1 text exactly; any other text leaves dms6 unset.
-        Select Case text1
+        Select Case ComboBox1.Text
             Case "1:100万"
                 j = 4
                 w = 6
