@@ -7,6 +7,9 @@ Partial Public Class Form1
     ' One font serves every cell that DataGridView1_CellFormatting styles.
     Private ReadOnly cellFont As New Font("宋体", 10)
 
+    ' Scale letters from 1:100万 (A) to 1:500 (K), in the order of ComboBox2's items.
+    Private Const ScaleLetters As String = "ABCDEFGHIJK"
+
     Private Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
 
     End Sub
@@ -129,7 +132,7 @@ Partial Public Class Form1
             Case Else
                 T3 = ""
         End Select
-        Dim fromScale As Integer = "ABCDEFGHIJK".IndexOf(T3)
+        Dim fromScale As Integer = ScaleLetters.IndexOf(T3)
         Dim toScale As Integer = ComboBox2.Items.IndexOf(ComboBox2.Text)
         If T3 = "" Or fromScale < 0 Then
             MsgBox("图幅号输入有误，请重新输入")
@@ -168,7 +171,7 @@ Partial Public Class Form1
         Dim digits As String = "000"
         If scaleIndex = 0 Then Return rowColumn
         If scaleIndex >= 9 Then digits = "0000"
-        Return rowColumn & "ABCDEFGHIJK".Substring(scaleIndex, 1) & Format(row, digits) & Format(column, digits)
+        Return rowColumn & ScaleLetters.Substring(scaleIndex, 1) & Format(row, digits) & Format(column, digits)
     End Function
 
     Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged
